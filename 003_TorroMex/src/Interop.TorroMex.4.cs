@@ -1,0 +1,42 @@
+namespace TorroMex
+{
+    using System;
+    using System.Runtime.CompilerServices;
+    using System.Runtime.InteropServices;
+
+    /// <summary>
+    /// COM coclass wrapper; every member is implemented by the registered component, so instances
+    /// work only where that class GUID is registered. ClassInterface 0 means no class interface is
+    /// generated, so callers go through the declared interfaces.
+    /// </summary>
+    [ComImport, ClassInterface((short) 0), ComSourceInterfaces("TorroMex.__clsActiveBlue\0\0"), TypeLibType((short) 2), Guid("08CBB287-6E63-417E-9ED3-45A689A9F58C")]
+    public class clsActiveBlueClass : _clsActiveBlue, clsActiveBlue, __clsActiveBlue_Event
+    {
+        /// <summary>
+        /// DispIds must match the component's type library; changing one breaks late-bound calls to
+        /// that member.
+        /// </summary>
+        [DispId(0x600300a0), MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void CancelSendReceive();
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x600300a7)]
+        public virtual extern bool RemoveDevice([In] int DeviceIndex);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x6003009e)]
+        public virtual extern void ShowAbout();
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x600300a8)]
+        public virtual extern ActiveBlueAuthenticateDeviceResult AuthenticateDevice([In] int DeviceIndex, [In, MarshalAs(UnmanagedType.BStr)] string Password);
+        [DispId(0x600300a6), MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern ActiveBlueReceiveFileResult ReceiveFile([In] int DeviceIndex = -1);
+        [DispId(0x600300aa), MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern bool ShowAddNewDevice([In] int hWndOwner = 0, [In] ActiveBlueDeviceFilter Classes = ActiveBlueDeviceFilter.abdf_All, [In] bool ShowSelectClass = false, [In, MarshalAs(UnmanagedType.BStr)] string InfoString = "", [In] bool SkipServicesPage = false);
+        [DispId(0x600300ab), MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern bool ShowAuthenticateDevice([In] int DeviceIndex, [In] int hWndOwner = 0);
+        [DispId(0x600300ac), MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern bool ShowDeviceProperties([In] int DeviceIndex, [In] int hWndOwner = 0);
+        [DispId(0x600300ad), MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern int ShowSelectDevice([In] int hWndOwner = 0, [In] ActiveBlueDeviceFilter Classes = ActiveBlueDeviceFilter.abdf_All, [In] bool ShowSelectClass = false, [In, MarshalAs(UnmanagedType.BStr)] string InfoString = "", [In] bool ShowSelectUnknown = false);
+        [DispId(0x600300a4), MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern ActiveBlueRefreshDeviceResult RefreshDevices();
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x600300a5)]
+        public virtual extern ActiveBlueSendFileResult SendFile([In] int DeviceIndex, [In, MarshalAs(UnmanagedType.BStr)] string File);
+    }
+}
