@@ -5,7 +5,7 @@ Imports TorroMex.ActiveBlueDeviceClassDetailed
 Friend Class Dialog
   Inherits System.Windows.Forms.Form
 
-  Private WithEvents ctrlActiveBlue As TorroMex.clsActiveBlue = New TorroMex.clsActiveBlueClass
+  Private WithEvents ctrlActiveBlue As TorroMex.clsActiveBlue = CreateObject("TorroMex.clsActiveBlue")
 
 
   ''' <summary>
@@ -17,25 +17,25 @@ Friend Class Dialog
 
     tmp = ""
     Select Case DeviceClass
-    Case ActiveBlueDeviceClass.abdcMiscellaneous
+    Case ActiveBlueDeviceClass.abdc_Miscellaneous
       tmp = "Miscellaneous"
-    Case ActiveBlueDeviceClass.abdcComputer
+    Case ActiveBlueDeviceClass.abdc_Computer
       tmp = "Computer"
-    Case ActiveBlueDeviceClass.abdcPhone
+    Case ActiveBlueDeviceClass.abdc_Phone
       tmp = "Phone"
-    Case ActiveBlueDeviceClass.abdcLAN
+    Case ActiveBlueDeviceClass.abdc_LAN
       tmp = "LAN"
-    Case ActiveBlueDeviceClass.abdcAudioVideo
+    Case ActiveBlueDeviceClass.abdc_AudioVideo
       tmp = "AudioVideo"
-    Case ActiveBlueDeviceClass.abdcPeripheral
+    Case ActiveBlueDeviceClass.abdc_Peripheral
       tmp = "Peripheral"
-    Case ActiveBlueDeviceClass.abdcImaging
+    Case ActiveBlueDeviceClass.abdc_Imaging
       tmp = "Imaging"
-    Case ActiveBlueDeviceClass.abdcWearable
+    Case ActiveBlueDeviceClass.abdc_Wearable
       tmp = "Wearable"
-    Case ActiveBlueDeviceClass.abdcToy
+    Case ActiveBlueDeviceClass.abdc_Toy
       tmp = "Toy"
-    Case ActiveBlueDeviceClass.abdcUncategorized
+    Case ActiveBlueDeviceClass.abdc_Uncategorized
       tmp = "Uncategorized"
     End Select
 
@@ -52,134 +52,134 @@ Friend Class Dialog
 
       tmp = ""
       Select Case DeviceClassDetailed
-        Case abcdUncategorized
+        Case abdcd_Uncategorized
           tmp = "Uncategorized"
-        Case abcdDesktop
+        Case abdcd_Computer_Desktop
           tmp = "Desktop"
-        Case abcdServer
+        Case abdcd_Computer_Server
           tmp = "Server"
-        Case abcdLaptop
+        Case abdcd_Computer_Laptop
           tmp = "Laptop"
-        Case abcdHandheldPCPDA
+        Case abdcd_Computer_Handheld_PC_PDA
           tmp = "Handheld_PC_PDA"
-        Case abcdPalmPCPDA
+        Case abdcd_Computer_Palm_PC_PDA
           tmp = "Palm_PC_PDA"
-        Case abcdWearable
+        Case abdcd_Computer_Wearable
           tmp = "Wearable"
 
-        Case abcdCellular
+        Case abdcd_Phone_Cellular
           tmp = "Cellular"
-        Case abcdCordless
+        Case abdcd_Phone_Cordless
           tmp = "Cordless"
-        Case abcdSmartPhone
+        Case abdcd_Phone_SmartPhone
           tmp = "SmartPhone"
-        Case abcdWiredModemOrVoiceGateway
+        Case abdcd_Phone_WiredModemOrVoiceGateway
           tmp = "WiredModemOrVoiceGateway"
-        Case abcdISDN
+        Case abdcd_Phone_ISDN
           tmp = "ISDN"
 
-        Case abcdFullyAvailable
+        Case abdcd_Lan_Utilized_000
           tmp = "FullyAvailable"
-        Case abcdUtilized17
+        Case abdcd_Lan_Utilized_017
           tmp = "Utilized 1-17%"
-        Case abcdUtilized33
+        Case abdcd_Lan_Utilized_033
           tmp = "Utilized 17-33%"
-        Case abcdUtilized50
+        Case abdcd_Lan_Utilized_050
           tmp = "Utilized 33-50%"
-        Case abcdUtilized67
+        Case abdcd_Lan_Utilized_067
           tmp = "Utilized 50-67%"
-        Case abcdUtilized83
+        Case abdcd_Lan_Utilized_083
           tmp = "Utilized 67-83%"
-        Case abcdUtilized99
+        Case abdcd_Lan_Utilized_099
           tmp = "Utilized 83-99%"
-        Case abcdUtilized100
+        Case abdcd_Lan_Utilized_100
           tmp = "Utilized 100%"
 
-        Case abcdWearableHeadset
+        Case abdcd_AV_WearableHeadset
           tmp = "WearableHeadset"
-        Case abcdHandsFree
+        Case abdcd_AV_HandsFree
           tmp = "HandsFree"
-        Case abcdMicrophone
+        Case abdcd_AV_Microphone
           tmp = "Microphone"
-        Case abcdLoudspeaker
+        Case abdcd_AV_Loudspeaker
           tmp = "Loudspeaker"
-        Case abcdHeadphones
+        Case abdcd_AV_Headphones
           tmp = "Headphones"
-        Case abcdPortableAudio
+        Case abdcd_AV_PortableAudio
           tmp = "PortableAudio"
-        Case abcdCarAudio
+        Case abdcd_AV_CarAudio
           tmp = "CarAudio"
-        Case abcdSetTopBox
+        Case abdcd_AV_SetTopBox
           tmp = "SetTopBox"
-        Case abcdHiFiAudio
+        Case abdcd_AV_HiFiAudio
           tmp = "HiFiAudio"
-        Case abcdVCR
+        Case abdcd_AV_VCR
           tmp = "VCR"
-        Case abcdVideoCamera
+        Case abdcd_AV_VideoCamera
           tmp = "VideoCamera"
-        Case abcdCamcorder
+        Case abdcd_AV_Camcorder
           tmp = "Camcorder"
-        Case abcdVideoMonitor
+        Case abdcd_AV_VideoMonitor
           tmp = "VideoMonitor"
-        Case abcdVideoDisplayAndLoudspeaker
+        Case abdcd_AV_VideoDisplayAndLoudspeaker
           tmp = "VideoDisplayAndLoudspeaker"
-        Case abcdVideoConferencing
+        Case abdcd_AV_VideoConferencing
           tmp = "VideoConferencing"
-        Case abcdGaming2
+        Case abdcd_AV_Gaming
           tmp = "Gaming"
 
-        Case abcdKeyboard
+        Case abdcd_Peripheral_Keyboard
           tmp = "Keyboard"
-        Case abcdMouse
+        Case abdcd_Peripheral_Mouse
           tmp = "Mouse"
-        Case abcdKeyboardAndMouse
+        Case abdcd_Peripheral_KeyboardAndMouse
           tmp = "KeyboardAndMouse"
-        Case abcdJoystick
+        Case abdcd_Peripheral_Joystick
           tmp = "Joystick"
-        Case abcdGamepad
+        Case abdcd_Peripheral_Gamepad
           tmp = "Gamepad"
-        Case abcdRemoteControl
+        Case abdcd_Peripheral_RemoteControl
           tmp = "RemoteControl"
-        Case abcdSensingDevice
+        Case abdcd_Peripheral_SensingDevice
           tmp = "SensingDevice"
-        Case abcdDigitizerTablet
+        Case abdcd_Peripheral_DigitizerTablet
           tmp = "DigitizerTablet"
-        Case abcdCardReader
+        Case abdcd_Peripheral_CardReader
           tmp = "CardReader"
 
-        Case abcdDisplay
+        Case abdcd_Imaging_Display
           tmp = "Display"
-        Case abcdCamera
+        Case abdcd_Imaging_Camera
           tmp = "Camera"
-        Case abcdScanner
+        Case abdcd_Imaging_Scanner
           tmp = "Scanner"
-        Case abcdPrinter
+        Case abdcd_Imaging_Printer
           tmp = "Printer"
-        Case abcdMultiDevice
+        Case abdcd_Imaging_MultiDevice
           tmp = "MultiDevice"
-        Case abcdScannerPrinter
+        Case abdcd_Imaging_ScannerPrinter
           tmp = "ScannerPrinter"
 
-        Case abcdWatch
+        Case abdcd_Wearable_Watch
           tmp = "Watch"
-        Case abcdPager
+        Case abdcd_Wearable_Pager
           tmp = "Pager"
-        Case abcdJacket
+        Case abdcd_Wearable_Jacket
           tmp = "Jacket"
-        Case abcdHelmet
+        Case abdcd_Wearable_Helmet
           tmp = "Helmet"
-        Case abcdGlasses
+        Case abdcd_Wearable_Glasses
           tmp = "Glasses"
 
-        Case abcdRobot
+        Case abdcd_Toy_Robot
           tmp = "Robot"
-        Case abcdVehicle
+        Case abdcd_Toy_Vehicle
           tmp = "Vehicle"
-        Case abcdDoll
+        Case abdcd_Toy_Doll
           tmp = "Doll"
-        Case abcdController
+        Case abdcd_Toy_Controller
           tmp = "Controller"
-        Case abcdGame
+        Case abdcd_Toy_Game
           tmp = "Game"
 
       End Select
@@ -223,12 +223,12 @@ Friend Class Dialog
 
       If device.SubItems.Count < 4 Then device.SubItems.Add("")
       ' "Short Date" and "Long Time" are named formats that follow the current culture.
-      device.SubItems(3).Text = Format(ctrlActiveBlue.Device(index).LastSeen, "Short Date") & ", " & _
-                                Format(ctrlActiveBlue.Device(index).LastSeen, "Long Time")
+      device.SubItems(3).Text = Strings.Format(ctrlActiveBlue.Device(index).LastSeen, "Short Date") & ", " & _
+                                Strings.Format(ctrlActiveBlue.Device(index).LastSeen, "Long Time")
 
       If device.SubItems.Count < 5 Then device.SubItems.Add("")
-      device.SubItems(4).Text = Format(ctrlActiveBlue.Device(index).LastUsed, "Short Date") & ", " & _
-                                Format(ctrlActiveBlue.Device(index).LastUsed, "Long Time")
+      device.SubItems(4).Text = Strings.Format(ctrlActiveBlue.Device(index).LastUsed, "Short Date") & ", " & _
+                                Strings.Format(ctrlActiveBlue.Device(index).LastUsed, "Long Time")
 
       If device.SubItems.Count < 6 Then device.SubItems.Add("")
       device.SubItems(5).Text = IIf(ctrlActiveBlue.Device(index).Remembered, "YES", "NO")
@@ -347,15 +347,15 @@ Friend Class Dialog
         ' Result values without a Case leave blnChanged False, which rebuilds the list only if the
         ' device was authenticated before.
         Select Case AuthenticateDeviceResult
-          Case ActiveBlueAuthenticateDeviceResult.abadrSuccess
+          Case ActiveBlueAuthenticateDeviceResult.abadr_SUCCESS
             blnChanged = blnOldState
-          Case ActiveBlueAuthenticateDeviceResult.abadrAuthenticationCanceled
+          Case ActiveBlueAuthenticateDeviceResult.abadr_CANCELLED
             'nothing changed, but shows, that we need user interaction to authenticate!
             cmdAuthenticate.Enabled = True
             Exit Sub
-          Case ActiveBlueAuthenticateDeviceResult.abadrAuthenticationFailed, ActiveBlueAuthenticateDeviceResult.abadrDeviceNotAvailable
+          Case ActiveBlueAuthenticateDeviceResult.abadr_ERROR, ActiveBlueAuthenticateDeviceResult.abadr_TIMEOUT
             blnChanged = False 'device state unknown
-          Case ActiveBlueAuthenticateDeviceResult.abadrSuccessDeviceHasChanged
+          Case ActiveBlueAuthenticateDeviceResult.abadr_SUCCESS_CHANGED
             blnChanged = True 'its authenticated
         End Select
       Case MsgBoxResult.Cancel 'cancel
@@ -399,7 +399,7 @@ Friend Class Dialog
     RefreshDeviceResult = ctrlActiveBlue.RefreshDevices()
 
     Select Case RefreshDeviceResult
-      Case ActiveBlueRefreshDeviceResult.abrdrError, ActiveBlueRefreshDeviceResult.abrdrNoChanges
+      Case ActiveBlueRefreshDeviceResult.abrdr_BUSY, ActiveBlueRefreshDeviceResult.abrdr_NO_CHANGE
         'do nothing (no changes)
       Case Else
         FillDeviceList()
@@ -480,7 +480,7 @@ Friend Class Dialog
   ''' </summary>
   Private Sub cmdExit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdExit.Click
   '/** lets the user close the application
-    If ctrlActiveBlue.SendReceiveState <> ActiveBlueSendReceiveState.abfrsIdle Then
+    If ctrlActiveBlue.SendReceiveState <> ActiveBlueSendReceiveState.absrs_NONE Then
     '/** if we are running a sendfile or receivefile process, cancel it!
       ctrlActiveBlue.CancelSendReceive()
     Else
@@ -525,21 +525,21 @@ Friend Class Dialog
     ReceiveFileResult = ctrlActiveBlue.ReceiveFile(DeviceIndex) 'until (app/device) cancels receiving process
     ' Results without a Case show no message; the controls below are restored for every result.
     Select Case ReceiveFileResult
-      Case ActiveBlueReceiveFileResult.abfrrSuccess
+      Case ActiveBlueReceiveFileResult.abrfr_SUCCESS
         MsgBox("File Received!", MsgBoxStyle.Information)
-      Case ActiveBlueReceiveFileResult.abfrrSuccessCanceledByLocalApp
+      Case ActiveBlueReceiveFileResult.abrfr_CANCEL
         MsgBox("Receiving progress cancelled by app!", MsgBoxStyle.Exclamation)
-      Case ActiveBlueReceiveFileResult.abfrrSuccessCanceledByRemoteApp
+      Case ActiveBlueReceiveFileResult.abrfr_CANCELERROR
         MsgBox("Receiving progress cancelled by device!", MsgBoxStyle.Exclamation)
-      Case ActiveBlueReceiveFileResult.abfrrWaitingReceivingAlready
+      Case ActiveBlueReceiveFileResult.abrfr_BUSY
         MsgBox("We are already waiting for a filetransfer or transferring a file! Please wait!", MsgBoxStyle.Exclamation)
-      Case ActiveBlueReceiveFileResult.abfrrBluetoothNotSupported
+      Case ActiveBlueReceiveFileResult.abrfr_ERRSYSTEM
         MsgBox("Bluetooth not supported!", MsgBoxStyle.Critical)
-      Case ActiveBlueReceiveFileResult.abfcrIncomingConnectionsNotAllowed
+      Case ActiveBlueReceiveFileResult.abrfr_ERRNOTCONNECTABLE
         MsgBox("Incoming connections not allowed on this system!", MsgBoxStyle.Critical)
-      Case ActiveBlueReceiveFileResult.abfrrDeviceIndexNotValid
+      Case ActiveBlueReceiveFileResult.abrfr_ERRDEVICE
         MsgBox("Deviceindex not valid!", MsgBoxStyle.Critical)
-      Case ActiveBlueReceiveFileResult.abfrrError
+      Case ActiveBlueReceiveFileResult.abrfr_INTERNALERROR
         MsgBox("Error in ActiveBlue-Control!", MsgBoxStyle.Critical)
     End Select
 
@@ -613,25 +613,25 @@ Friend Class Dialog
     Me.Refresh()
 
     Select Case ctrlActiveBlue.SendFile(ctrlActiveBlue.CurrentDevice, Filename) 'DO NOT WAIT UNTIL FILE SENT!!!
-      Case ActiveBlueSendFileResult.abfsrSuccess
+      Case ActiveBlueSendFileResult.absfr_SUCCESS
         MsgBox("File send!", MsgBoxStyle.Information)
-      Case ActiveBlueSendFileResult.abfsrSuccessCanceledByLocalApp
+      Case ActiveBlueSendFileResult.absfr_CANCEL
         MsgBox("Sending progress cancelled by app!", MsgBoxStyle.Exclamation)
-      Case ActiveBlueSendFileResult.abfsrSuccessCanceledByRemoteApp
+      Case ActiveBlueSendFileResult.absfr_CANCELERROR
         MsgBox("Sending progress cancelled by device!", MsgBoxStyle.Exclamation)
-      Case ActiveBlueSendFileResult.abfsrTimeoutSendingCanceled
+      Case ActiveBlueSendFileResult.absfr_TIMEOUT
         MsgBox("Time out! Sending progress cancelled!", MsgBoxStyle.Exclamation)
-      Case ActiveBlueSendFileResult.abfsrWaitingSendingAlready
+      Case ActiveBlueSendFileResult.absfr_BUSY
         MsgBox("We are already waiting for a filetransfer or transferring a file! Please wait!", MsgBoxStyle.Exclamation)
-      Case ActiveBlueSendFileResult.abfsrDeviceBusy
+      Case ActiveBlueSendFileResult.absfr_DEVICEBUSY
         MsgBox("Device busy! Please try later!", MsgBoxStyle.Critical)
-      Case ActiveBlueSendFileResult.abfsrBluetoothNotSupported
+      Case ActiveBlueSendFileResult.absfr_ERRSYSTEM
         MsgBox("Bluetooth not supported!", MsgBoxStyle.Critical)
-      Case ActiveBlueSendFileResult.abfsrDeviceIndexNotValid
+      Case ActiveBlueSendFileResult.absfr_ERRDEVICE
         MsgBox("Deviceindex not valid!", MsgBoxStyle.Critical)
-      Case ActiveBlueSendFileResult.abfsrFilenameNotValid
+      Case ActiveBlueSendFileResult.absfr_ERRFILE
         MsgBox("Filename not valid!", MsgBoxStyle.Critical)
-      Case ActiveBlueSendFileResult.abfsrError
+      Case ActiveBlueSendFileResult.absfr_INTERNALERROR
         MsgBox("Error in ActiveBlue-Control!", MsgBoxStyle.Critical)
     End Select
 
@@ -658,7 +658,7 @@ Friend Class Dialog
     ' Result values other than the four listed leave the list unfilled and the controls as the
     ' designer set them.
     Select Case ctrlActiveBlue.BluetoothAvailable 'check if bluetooth-stack installed
-      Case ActiveBlueBluetoothAvailableResult.abbarNotInstalled, ActiveBlueBluetoothAvailableResult.abbarNotAvailable
+      Case ActiveBlueAvailable.aba_NONE
         '/** bluetooth not available on current system
         Label1.Text = "Bluetooth not available on this system"
         ' Without Bluetooth only About and Exit remain usable.
@@ -673,7 +673,7 @@ Friend Class Dialog
         Next
         On Error GoTo 0
 
-      Case ActiveBlueBluetoothAvailableResult.abbarBroadcomInstalled, ActiveBlueBluetoothAvailableResult.abbarIVTInstalled
+      Case ActiveBlueAvailable.aba_WC_STACK, ActiveBlueAvailable.aba_MS_STACK
       '/* BEGIN PART2.3 ******************************************************
         FillDeviceList()
       '/* END *****************************************************************************
@@ -684,7 +684,7 @@ Friend Class Dialog
   Private Sub Dialog_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As FormClosingEventArgs) Handles MyBase.FormClosing
     ' Closing by title bar or Alt+F4 is refused while SendReceiveState is not idle; cmdExit has to
     ' cancel the transfer first.
-    If ctrlActiveBlue.SendReceiveState <> ActiveBlueSendReceiveState.abfrsIdle Then
+    If ctrlActiveBlue.SendReceiveState <> ActiveBlueSendReceiveState.absrs_NONE Then
       Beep()
       eventArgs.Cancel = True '/** disable the closing of the form by the user (alt-f4, x in titlebar, ...) until receive process finished whithmanual intervention
     Else
@@ -709,20 +709,20 @@ Friend Class Dialog
 
     ' adcAdded changes the number of devices and so the indexes held in the tags; only a full
     ' rebuild keeps rows and indexes in step.
-    If (eChanged And ActiveBlueDevicesChangedResult.adcAdded) = ActiveBlueDevicesChangedResult.adcAdded Then
+    If (eChanged And ActiveBlueDevicesChangedResult.abdcr_DEVICES_CHANGED) = ActiveBlueDevicesChangedResult.abdcr_DEVICES_CHANGED Then
     'FYI a device was add or deleted to list
       FillDeviceList()
-    ElseIf (eChanged And ActiveBlueDevicesChangedResult.AllFlags) <> ActiveBlueDevicesChangedResult.adcNone Then
+    ElseIf (eChanged And ActiveBlueDevicesChangedResult.abdcr_ALL) <> ActiveBlueDevicesChangedResult.abdcr_NO_CHANGE Then
     'FYI at least on device property changed
 
       '/* BEGIN PART2 ******************************************************
       For index = 0 To (lvwDevices.Items.Count - 1)
         tIndex = Val(lvwDevices.Items(index).Tag)
         lvwDevices.Items(index).Text = ctrlActiveBlue.Device(tIndex).Name
-        lvwDevices.Items(index).SubItems(3).Text = Format(ctrlActiveBlue.Device(tIndex).LastSeen, "Short Date") & ", " & _
-                                                   Format(ctrlActiveBlue.Device(tIndex).LastSeen, "Long Time")
-        lvwDevices.Items(index).SubItems(4).Text = Format(ctrlActiveBlue.Device(tIndex).LastUsed, "Short Date") & ", " & _
-                                                   Format(ctrlActiveBlue.Device(tIndex).LastUsed, "Long Time")
+        lvwDevices.Items(index).SubItems(3).Text = Strings.Format(ctrlActiveBlue.Device(tIndex).LastSeen, "Short Date") & ", " & _
+                                                   Strings.Format(ctrlActiveBlue.Device(tIndex).LastSeen, "Long Time")
+        lvwDevices.Items(index).SubItems(4).Text = Strings.Format(ctrlActiveBlue.Device(tIndex).LastUsed, "Short Date") & ", " & _
+                                                   Strings.Format(ctrlActiveBlue.Device(tIndex).LastUsed, "Long Time")
         lvwDevices.Items(index).SubItems(7).Text = IIf(ctrlActiveBlue.Device(tIndex).Connected, "YES", "NO")
       Next index
       '/* END *****************************************************************************
@@ -792,11 +792,11 @@ Friend Class Dialog
 
     ' A state without a Case leaves StatusText empty and clears the label.
     Select Case State
-      Case ActiveBlueReceiveFileState.abfssInitialize
+      Case ActiveBlueReceiveFileState.abrfs_PREPARE
         StatusText = "initialize..."
-      Case ActiveBlueReceiveFileState.abfrsWaiting
+      Case ActiveBlueReceiveFileState.abrfs_WAITING
         StatusText = "waiting..."
-      Case ActiveBlueReceiveFileState.abfrsReceiving
+      Case ActiveBlueReceiveFileState.abrfs_RECIEVING
         ' Only "\%" is replaced and the following "%" stays, so 40 shows "receiving... 40%".
         StatusText = Replace("receiving... \%%", "\%", PercentComplete.ToString)
     End Select
@@ -826,11 +826,11 @@ Friend Class Dialog
     shpSendFileStatus2.Refresh()
 
     Select Case State
-      Case ActiveBlueSendFileState.abfssInitialize
+      Case ActiveBlueSendFileState.absfs_PREPARE
         StatusText = "initialize..."
-      Case ActiveBlueSendFileState.abfrsWaiting
+      Case ActiveBlueSendFileState.absfs_CONNECT
         StatusText = "connecting..."
-      Case ActiveBlueSendFileState.abfrsSending
+      Case ActiveBlueSendFileState.absfs_SEND
         StatusText = Replace("sending... \%%", "\%", PercentComplete.ToString)
     End Select
     If lblSendFileStatus.Text <> StatusText Then

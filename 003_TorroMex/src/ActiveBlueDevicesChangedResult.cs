@@ -9,6 +9,7 @@ namespace TorroMex
 	[Guid("9DDCDBB2-713E-4F2D-995E-EBDB1D262CB1")]
 	public enum ActiveBlueDevicesChangedResult
 	{
+		abdcr_NO_CHANGE = 0,
 		abdcr_DEVICES_CHANGED = 1,
 		abdcr_DEVICES_NAME_CHANGED = 16,
 		abdcr_DEVICES_CLASS_CHANGED = 32,
@@ -18,5 +19,9 @@ namespace TorroMex
 		abdcr_DEVICES_LASTSEEN_CHANGED = 8192,
 		abdcr_DEVICES_LASTUSED_CHANGED = 16384,
 		abdcr_DEVICES_SERVICES_CHANGED = 65536,
+		/// <summary>
+		/// Every change bit above set together.
+		/// </summary>
+		abdcr_ALL = 91953,
 	}
 }

@@ -38,5 +38,24 @@ namespace TorroMex
         public virtual extern ActiveBlueRefreshDeviceResult RefreshDevices();
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x600300a5)]
         public virtual extern ActiveBlueSendFileResult SendFile([In] int DeviceIndex, [In, MarshalAs(UnmanagedType.BStr)] string File);
+        [DispId(0x68030000)]
+        public virtual extern ActiveBlueAvailable BluetoothAvailable { [MethodImpl(MethodImplOptions.InternalCall), DispId(0x68030000)] get; }
+        [DispId(0x68030001)]
+        public virtual extern int Devices { [MethodImpl(MethodImplOptions.InternalCall), DispId(0x68030001)] get; }
+        [DispId(0x68030002), System.Runtime.CompilerServices.IndexerName("Device")]
+        public virtual extern ActiveBlueDevice this[[In] int DeviceIndex] { [MethodImpl(MethodImplOptions.InternalCall), DispId(0x68030002)] get; }
+        [DispId(0x68030003)]
+        public virtual extern int CurrentDevice { [MethodImpl(MethodImplOptions.InternalCall), DispId(0x68030003)] get; [MethodImpl(MethodImplOptions.InternalCall), DispId(0x68030003)] [param: In] set; }
+        [DispId(0x68030004)]
+        public virtual extern bool AutoRefreshDevices { [MethodImpl(MethodImplOptions.InternalCall), DispId(0x68030004)] get; [MethodImpl(MethodImplOptions.InternalCall), DispId(0x68030004)] [param: In] set; }
+        [DispId(0x68030005)]
+        public virtual extern bool SupportUnknownDevices { [MethodImpl(MethodImplOptions.InternalCall), DispId(0x68030005)] get; [MethodImpl(MethodImplOptions.InternalCall), DispId(0x68030005)] [param: In] set; }
+        [DispId(0x68030006)]
+        public virtual extern ActiveBlueSendReceiveState SendReceiveState { [MethodImpl(MethodImplOptions.InternalCall), DispId(0x68030006)] get; }
+        public virtual extern event __clsActiveBlue_DevicesChangedEventHandler DevicesChanged;
+        public virtual extern event __clsActiveBlue_ReceivedEventHandler Received;
+        public virtual extern event __clsActiveBlue_RecievingEventHandler Recieving;
+        public virtual extern event __clsActiveBlue_SendingEventHandler Sending;
+        public virtual extern event __clsActiveBlue_PropertyChangedEventHandler PropertyChanged;
     }
 }

@@ -73,6 +73,11 @@ namespace TorroMex
 		[DispId(1610809475)]
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		public virtual extern int ShowSelectDevice([In] int hWndOwner = 0, [In] ActiveBlueDeviceFilter Classes = ActiveBlueDeviceFilter.abdf_All, [In] bool ShowSelectClass = false, [In] [MarshalAs(UnmanagedType.BStr)] string InfoString = "");
+
+		public virtual extern event __ActiveBlue_DevicesChangedEventHandler DevicesChanged;
+		public virtual extern event __ActiveBlue_ReceivedEventHandler Received;
+		public virtual extern event __ActiveBlue_RecievingEventHandler Recieving;
+		public virtual extern event __ActiveBlue_SendingEventHandler Sending;
 	}
 	[Guid("3BE9F57A-0121-421A-9E31-36ABBFA45348")]
 	public enum ActiveBlueAuthenticateDeviceResult
@@ -85,7 +90,11 @@ namespace TorroMex
 		abadr_TIMEOUT = -30,
 		abadr_ERROR = -20,
 		abadr_CANCELLED = -10,
-		abadr_SUCCESS = 0
+		abadr_SUCCESS = 0,
+		/// <summary>
+		/// Success that changed the device's authenticated state.
+		/// </summary>
+		abadr_SUCCESS_CHANGED = 1
 	}
 	[Guid("1048077D-9142-4E9E-966A-56E7CCAF81BD")]
 	public enum ActiveBlueAutoRefreshMode

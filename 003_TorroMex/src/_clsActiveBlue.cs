@@ -64,5 +64,29 @@ namespace TorroMex
 		[DispId(1610809517)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		int ShowSelectDevice([Optional, In, DefaultParameterValue(0)] int hWndOwner, [Optional, In, DefaultParameterValue(ActiveBlueDeviceFilter.abdf_All)] ActiveBlueDeviceFilter Classes, [Optional, In, DefaultParameterValue(false)] bool ShowSelectClass, [Optional, In, DefaultParameterValue("")][MarshalAs(UnmanagedType.BStr)] string InfoString, [Optional, In, DefaultParameterValue(false)] bool ShowSelectUnknown);
+		/// <summary>
+		/// aba_NONE when the system has no Bluetooth stack, else the stack found.
+		/// </summary>
+		[DispId(1745027072)]
+		ActiveBlueAvailable BluetoothAvailable { [MethodImpl(MethodImplOptions.InternalCall)] [DispId(1745027072)] get; }
+		/// <summary>
+		/// Number of devices in the device list; valid indexes run from 0 to Devices - 1.
+		/// </summary>
+		[DispId(1745027073)]
+		int Devices { [MethodImpl(MethodImplOptions.InternalCall)] [DispId(1745027073)] get; }
+		[DispId(1745027074)]
+		[IndexerName("Device")]
+		ActiveBlueDevice this[[In] int DeviceIndex] { [MethodImpl(MethodImplOptions.InternalCall)] [DispId(1745027074)] get; }
+		/// <summary>
+		/// Index of the current device, -1 for none.
+		/// </summary>
+		[DispId(1745027075)]
+		int CurrentDevice { [MethodImpl(MethodImplOptions.InternalCall)] [DispId(1745027075)] get; [MethodImpl(MethodImplOptions.InternalCall)] [DispId(1745027075)] [param: In] set; }
+		[DispId(1745027076)]
+		bool AutoRefreshDevices { [MethodImpl(MethodImplOptions.InternalCall)] [DispId(1745027076)] get; [MethodImpl(MethodImplOptions.InternalCall)] [DispId(1745027076)] [param: In] set; }
+		[DispId(1745027077)]
+		bool SupportUnknownDevices { [MethodImpl(MethodImplOptions.InternalCall)] [DispId(1745027077)] get; [MethodImpl(MethodImplOptions.InternalCall)] [DispId(1745027077)] [param: In] set; }
+		[DispId(1745027078)]
+		ActiveBlueSendReceiveState SendReceiveState { [MethodImpl(MethodImplOptions.InternalCall)] [DispId(1745027078)] get; }
 	}
 }
