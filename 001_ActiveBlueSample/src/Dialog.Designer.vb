@@ -125,8 +125,8 @@
         'chkAutoRefresh
         '
         Me.chkAutoRefresh.BackColor = System.Drawing.SystemColors.Control
-        Me.chkAutoRefresh.Checked = True
         Me.chkAutoRefresh.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.chkAutoRefresh.Checked = True
         Me.chkAutoRefresh.Cursor = System.Windows.Forms.Cursors.Default
         Me.chkAutoRefresh.ForeColor = System.Drawing.SystemColors.ControlText
         Me.chkAutoRefresh.Location = New System.Drawing.Point(8, 202)

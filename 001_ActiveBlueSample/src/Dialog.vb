@@ -444,8 +444,8 @@ Friend Class Dialog
         ' The compared string must be built the same way as the tag in FillDeviceList; a bare
         ' index such as "3" never equals "3x".
         If lvwDevices.Items(index).Tag = answer & "x" Then
-          lvwDevices.Items(index).Selected = True
           lvwDevices.FocusedItem = lvwDevices.Items(index)
+          lvwDevices.Items(index).Selected = True
           cmdRemoveDevice.Enabled = ctrlActiveBlue.Device(answer).Authenticated
           Exit For
         End If
@@ -583,7 +583,7 @@ Friend Class Dialog
       If .InitialDirectory = "" Then
         .InitialDirectory = My.Application.Info.DirectoryPath
       End If
-      .ShowDialog()
+      If .ShowDialog() = DialogResult.Cancel Then .FileName = ""
       Filename = .FileName
       '/* END *****************************************************************************
     End With

@@ -87,9 +87,7 @@ namespace ActiveBlueStandIn
 				{
 					device.Name = seen.Name;
 					device.ClassDetailed = seen.ClassDetailed;
-					device.InRange = true;
-					if (old == null || !old.InRange)
-						device.LastSeen = DateTime.Now;
+					device.LastSeen = DateTime.Now;
 				}
 				if (old == null)
 					continue;

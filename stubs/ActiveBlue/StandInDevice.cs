@@ -15,7 +15,6 @@ namespace ActiveBlueStandIn
 		public string Address;
 		public string Folder;
 		public string Pin;
-		public bool InRange;
 
 		public string Name { get; set; }
 		public ActiveBlueDeviceClassDetailed ClassDetailed { get; set; }
@@ -49,7 +48,7 @@ namespace ActiveBlueStandIn
 				string file = Path.Combine(folder, "device.txt");
 				if (!File.Exists(file))
 					continue;
-				var device = new StandInDevice { Folder = folder, InRange = true };
+				var device = new StandInDevice { Folder = folder };
 				foreach (string line in File.ReadAllLines(file))
 				{
 					string[] pair = line.Split(new[] { '=' }, 2);
