@@ -64,19 +64,19 @@ Friend Class Harness
   End Function
 
   ''' <summary>
-  ''' Runs click and answers each modal window it opens, in turn, with the next of answers.
-  ''' The text of every message box is kept in Messages.
+  ''' Runs click and answers each modal window it opens, in turn, with the next of answers; one
+  ''' more is closed, and fails the test. The text of every message box is kept in Messages.
   ''' </summary>
   Public Sub Answer(ByVal click As Action, ByVal ParamArray answers() As Action(Of Form))
     Dim answered As New List(Of Form)
     Dim timer As New Timer With {.Interval = 30}
     AddHandler timer.Tick, Sub()
                              For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                               If f IsNot Dlg AndAlso f.Visible AndAlso Not answered.Contains(f) AndAlso answered.Count < answers.Length Then
+                               If f IsNot Dlg AndAlso f.Visible AndAlso Not answered.Contains(f) Then
                                  answered.Add(f)
                                  Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                                  If text IsNot Nothing Then Messages.Add(CStr(text.GetValue(f)))
-                                 answers(answered.Count - 1)(f)
+                                 If answered.Count > answers.Length Then f.Close() Else answers(answered.Count - 1)(f)
                                End If
                              Next
                            End Sub
