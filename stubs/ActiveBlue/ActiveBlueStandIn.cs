@@ -348,7 +348,7 @@ namespace ActiveBlueStandIn
 				return;
 			if (!connected)
 				Save();
-			RaiseDevicesChanged((int)(ActiveBlueDevicesChangedResult.abdcr_DEVICES_CONNECTED_CHANGED | ActiveBlueDevicesChangedResult.abdcr_DEVICES_LASTUSED_CHANGED));
+			RaiseDevicesChanged((int)ActiveBlueDevicesChangedResult.abdcr_DEVICES_CONNECTED_CHANGED | Changed(!connected, ActiveBlueDevicesChangedResult.abdcr_DEVICES_LASTUSED_CHANGED));
 		}
 
 		/// <summary>
