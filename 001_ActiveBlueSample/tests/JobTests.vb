@@ -229,9 +229,16 @@ Public Class JobTests
       h.Device("Phone", ActiveBlueDeviceClassDetailed.abdcd_Phone_SmartPhone, True)
       Dim dlg = h.Open()
       h.Current(0)
-      Harness.When(Function() dlg.lblReceiveFileStatus.Text = "waiting...", Sub() dlg.cmdCancelReceiveFile.PerformClick())
+      Dim enabled = Function(state As Boolean) String.Join(",", dlg.Controls.Cast(Of Control)().Where(Function(c) c.Enabled = state).Select(Function(c) c.Name).OrderBy(Function(n) n))
+      Dim during As String = ""
+      Harness.When(Function() dlg.lblReceiveFileStatus.Text = "waiting...", Sub()
+                                                                              during = enabled(True)
+                                                                              dlg.cmdCancelReceiveFile.PerformClick()
+                                                                            End Sub)
       h.Answer(Sub() dlg.cmdReceiveFile.PerformClick(), Harness.Press("OK"))
       Assert.Equal("Receiving progress cancelled by app!", h.Messages(0))
+      Assert.Equal("cmdCancelReceiveFile,cmdExit,lblReceiveFileStatus", during)
+      Assert.Equal("cmdCancelReceiveFile,cmdCancelSendFile,cmdRemoveDevice", enabled(False))
     End Using
   End Sub
 

@@ -67,22 +67,4 @@ Public Class RuleTests
     End Using
   End Sub
 
-  <Fact>
-  Public Sub TransferLeavesOnlyItsCancelAndExitEnabled()
-    Using h As New Harness()
-      h.Device("Phone", ActiveBlueDeviceClassDetailed.abdcd_Phone_SmartPhone, True)
-      Dim dlg = h.Open()
-      h.Current(0)
-      Dim enabled = Function(state As Boolean) String.Join(",", dlg.Controls.Cast(Of Control)().Where(Function(c) c.Enabled = state).Select(Function(c) c.Name).OrderBy(Function(n) n))
-      Dim during As String = ""
-      Harness.When(Function() dlg.lblReceiveFileStatus.Text = "waiting...", Sub()
-                                                                              during = enabled(True)
-                                                                              dlg.cmdCancelReceiveFile.PerformClick()
-                                                                            End Sub)
-      h.Answer(Sub() dlg.cmdReceiveFile.PerformClick(), Harness.Press("OK"))
-      Assert.Equal("cmdCancelReceiveFile,cmdExit,lblReceiveFileStatus", during)
-      Assert.Equal("cmdCancelReceiveFile,cmdCancelSendFile,cmdRemoveDevice", enabled(False))
-    End Using
-  End Sub
-
 End Class

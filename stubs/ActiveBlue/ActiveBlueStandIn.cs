@@ -17,7 +17,6 @@ using TorroMex;
 namespace ActiveBlueStandIn
 {
 	[ProgId("TorroMex.clsActiveBlue")]
-	[ClassInterface(ClassInterfaceType.None)]
 	public class ActiveBlueStandIn : clsActiveBlue, IConnectionPointContainer, IConnectionPoint
 	{
 		const int ChunkSize = 8192;
