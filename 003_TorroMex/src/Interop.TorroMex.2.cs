@@ -250,8 +250,8 @@ namespace TorroMex
 
         public void Dispose()
         {
-            // Runs Finalize directly, and SuppressFinalize then keeps the garbage collector from
-            // running it a second time.
+            // Runs Finalize (in __ActiveBlue.cs) directly. It hides Object.Finalize rather than
+            // overriding it, so the garbage collector never runs it.
             this.Finalize();
             GC.SuppressFinalize(this);
         }

@@ -298,8 +298,8 @@ namespace TorroMex
 
         public void Dispose()
         {
-            // Finalize is run here directly, and SuppressFinalize stops the garbage collector from
-            // running it again.
+            // Finalize (in __clsActiveBlue.cs) is run here directly. It hides Object.Finalize
+            // rather than overriding it, so the garbage collector never runs it.
             this.Finalize();
             GC.SuppressFinalize(this);
         }
