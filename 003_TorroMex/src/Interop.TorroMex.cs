@@ -149,11 +149,11 @@ namespace TorroMex
 		/// </summary>
 		public int m_dwCookie;
 
-		public void DevicesChanged(ActiveBlueDevicesChangedResult a)
+		public void DevicesChanged(ActiveBlueDevicesChangedResult eChanged)
 		{
 			if (m_DevicesChangedDelegate != null)
 			{
-				m_DevicesChangedDelegate(a);
+				m_DevicesChangedDelegate(eChanged);
 			}
 		}
 
@@ -161,11 +161,11 @@ namespace TorroMex
 		/// The last argument is passed by reference, so a handler can change it and the control
 		/// reads the new value back after the call returns.
 		/// </summary>
-		public void Received(string a, string b, bool c, bool d, string e, string f, ref bool g)
+		public void Received(string DeviceID, string DeviceName, bool DeviceAuthenticated, bool DeviceRemembered, string File, string OriginalFilename, ref bool DeleteFile)
 		{
 			if (m_ReceivedDelegate != null)
 			{
-				m_ReceivedDelegate(a, b, c, d, e, f, ref g);
+				m_ReceivedDelegate(DeviceID, DeviceName, DeviceAuthenticated, DeviceRemembered, File, OriginalFilename, ref DeleteFile);
 			}
 		}
 
@@ -173,19 +173,19 @@ namespace TorroMex
 		/// Recieving keeps the spelling of the control's own event, and renaming it here would
 		/// break the match with that event.
 		/// </summary>
-		public void Recieving(ActiveBlueReceiveFileState a, string b, string c, bool d, bool e, int f, ref bool g)
+		public void Recieving(ActiveBlueReceiveFileState State, string DeviceID, string DeviceName, bool DeviceAuthenticated, bool DeviceRemembered, int PercentComplete, ref bool Cancel)
 		{
 			if (m_RecievingDelegate != null)
 			{
-				m_RecievingDelegate(a, b, c, d, e, f, ref g);
+				m_RecievingDelegate(State, DeviceID, DeviceName, DeviceAuthenticated, DeviceRemembered, PercentComplete, ref Cancel);
 			}
 		}
 
-		public void Sending(ActiveBlueSendFileState a, string b, string c, int d, ref bool e)
+		public void Sending(ActiveBlueSendFileState State, string DeviceID, string DeviceName, int PercentComplete, ref bool Cancel)
 		{
 			if (m_SendingDelegate != null)
 			{
-				m_SendingDelegate(a, b, c, d, ref e);
+				m_SendingDelegate(State, DeviceID, DeviceName, PercentComplete, ref Cancel);
 			}
 		}
 
@@ -222,43 +222,43 @@ namespace TorroMex
 
 		public int m_dwCookie;
 
-		public void DevicesChanged(ActiveBlueDevicesChangedResult a)
+		public void DevicesChanged(ActiveBlueDevicesChangedResult eChanged)
 		{
 			if (m_DevicesChangedDelegate != null)
 			{
-				m_DevicesChangedDelegate(a);
+				m_DevicesChangedDelegate(eChanged);
 			}
 		}
 
-		public void Received(string a, string b, bool c, bool d, string e, string f, ref bool g)
+		public void Received(string DeviceID, string DeviceName, bool DeviceAuthenticated, bool DeviceRemembered, string File, string OriginalFilename, ref bool DeleteFile)
 		{
 			if (m_ReceivedDelegate != null)
 			{
-				m_ReceivedDelegate(a, b, c, d, e, f, ref g);
+				m_ReceivedDelegate(DeviceID, DeviceName, DeviceAuthenticated, DeviceRemembered, File, OriginalFilename, ref DeleteFile);
 			}
 		}
 
-		public void Recieving(ActiveBlueReceiveFileState a, string b, string c, bool d, bool e, int f, ref bool g)
+		public void Recieving(ActiveBlueReceiveFileState State, string DeviceID, string DeviceName, bool DeviceAuthenticated, bool DeviceRemembered, int PercentComplete, ref bool Cancel)
 		{
 			if (m_RecievingDelegate != null)
 			{
-				m_RecievingDelegate(a, b, c, d, e, f, ref g);
+				m_RecievingDelegate(State, DeviceID, DeviceName, DeviceAuthenticated, DeviceRemembered, PercentComplete, ref Cancel);
 			}
 		}
 
-		public void Sending(ActiveBlueSendFileState a, string b, string c, int d, ref bool e)
+		public void Sending(ActiveBlueSendFileState State, string DeviceID, string DeviceName, int PercentComplete, ref bool Cancel)
 		{
 			if (m_SendingDelegate != null)
 			{
-				m_SendingDelegate(a, b, c, d, ref e);
+				m_SendingDelegate(State, DeviceID, DeviceName, PercentComplete, ref Cancel);
 			}
 		}
 
-		public void PropertyChanged(string a)
+		public void PropertyChanged(string PropertyName)
 		{
 			if (m_PropertyChangedDelegate != null)
 			{
-				m_PropertyChangedDelegate(a);
+				m_PropertyChangedDelegate(PropertyName);
 			}
 		}
 

@@ -6,10 +6,10 @@ namespace TorroMex
 
     /// <summary>
     /// COM coclass wrapper; every member is implemented by the registered component, so instances
-    /// work only where that class GUID is registered. ClassInterface 0 means no class interface is
-    /// generated, so callers go through the declared interfaces.
+    /// work only where that class GUID is registered. ClassInterfaceType.None means no class
+    /// interface is generated, so callers go through the declared interfaces.
     /// </summary>
-    [ComImport, ClassInterface((short) 0), ComSourceInterfaces("TorroMex.__clsActiveBlue\0\0"), TypeLibType((short) 2), Guid("08CBB287-6E63-417E-9ED3-45A689A9F58C")]
+    [ComImport, ClassInterface(ClassInterfaceType.None), ComSourceInterfaces("TorroMex.__clsActiveBlue\0\0"), TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("08CBB287-6E63-417E-9ED3-45A689A9F58C")]
     public class clsActiveBlueClass : _clsActiveBlue, clsActiveBlue, __clsActiveBlue_Event
     {
         /// <summary>
@@ -42,7 +42,7 @@ namespace TorroMex
         public virtual extern ActiveBlueAvailable BluetoothAvailable { [MethodImpl(MethodImplOptions.InternalCall), DispId(0x68030000)] get; }
         [DispId(0x68030001)]
         public virtual extern int Devices { [MethodImpl(MethodImplOptions.InternalCall), DispId(0x68030001)] get; }
-        [DispId(0x68030002), System.Runtime.CompilerServices.IndexerName("Device")]
+        [DispId(0x68030002), IndexerName("Device")]
         public virtual extern ActiveBlueDevice this[[In] int DeviceIndex] { [MethodImpl(MethodImplOptions.InternalCall), DispId(0x68030002)] get; }
         [DispId(0x68030003)]
         public virtual extern int CurrentDevice { [MethodImpl(MethodImplOptions.InternalCall), DispId(0x68030003)] get; [MethodImpl(MethodImplOptions.InternalCall), DispId(0x68030003)] [param: In] set; }
