@@ -569,7 +569,6 @@ Friend Class Dialog
   Dim ctl As System.Windows.Forms.Control
   Dim Filename As String = ""
     With CommonDialog1Open
-      '/* BEGIN PART2.1.1 ******************************************************
       .DefaultExt = ""
       .Title = "Send file"
       .Filter = "All Files (*.*)|*.*|*.bmp;*.jpg;*.mp3;*.wma|*.bmp;*.jpg;*.mp3;*.wma"
@@ -585,7 +584,6 @@ Friend Class Dialog
       End If
       If .ShowDialog() = DialogResult.Cancel Then .FileName = ""
       Filename = .FileName
-      '/* END *****************************************************************************
     End With
 
     ' An empty name ends here, before any control is disabled.
@@ -674,9 +672,7 @@ Friend Class Dialog
         On Error GoTo 0
 
       Case ActiveBlueAvailable.aba_WC_STACK, ActiveBlueAvailable.aba_MS_STACK
-      '/* BEGIN PART2.3 ******************************************************
         FillDeviceList()
-      '/* END *****************************************************************************
     End Select
 
   End Sub
@@ -715,7 +711,6 @@ Friend Class Dialog
     ElseIf (eChanged And ActiveBlueDevicesChangedResult.abdcr_ALL) <> ActiveBlueDevicesChangedResult.abdcr_NO_CHANGE Then
     'FYI at least on device property changed
 
-      '/* BEGIN PART2 ******************************************************
       For index = 0 To (lvwDevices.Items.Count - 1)
         tIndex = Val(lvwDevices.Items(index).Tag)
         lvwDevices.Items(index).Text = ctrlActiveBlue.Device(tIndex).Name
@@ -725,7 +720,6 @@ Friend Class Dialog
                                                    Strings.Format(ctrlActiveBlue.Device(tIndex).LastUsed, "Long Time")
         lvwDevices.Items(index).SubItems(7).Text = IIf(ctrlActiveBlue.Device(tIndex).Connected, "YES", "NO")
       Next index
-      '/* END *****************************************************************************
     Else 'strange
       ' No known flag is set, so the whole list is rebuilt.
       FillDeviceList()
@@ -737,7 +731,6 @@ Friend Class Dialog
                                       ByVal File As String, ByVal OriginalFilename As String, ByRef DeleteFile As Boolean) Handles ctrlActiveBlue.Received
   Dim MsgText As String
   
-  '/* BEGIN PART2.2 ******************************************************
       MsgText = "We successfully received a file from \%.\n\n"
       MsgText = MsgText & "Received file:    \t\%\n"
       MsgText = MsgText & "Original filename:\t\%\n\n"
@@ -766,7 +759,6 @@ Friend Class Dialog
       '******************************
       '!!!!!!!!!THE ORIGINAL FILENAME HOLDS IMPORTANT INFORMATIONS ABOUT THE SENT FILE!!!
       '******************************
-      '/* END *****************************************************************************
       End If
 
   End Sub
@@ -774,8 +766,6 @@ Friend Class Dialog
 
   Private Sub ctrlActiveBlue_Recieving(ByVal State As TorroMex.ActiveBlueReceiveFileState, ByVal DeviceID As String, ByVal DeviceName As String, ByVal DeviceAuthenticated As Boolean, ByVal DeviceRemembered As Boolean, ByVal PercentComplete As Integer, ByRef Cancel As Boolean) Handles ctrlActiveBlue.Recieving
   Dim StatusText As String = ""
-
-  '/* BEGIN PART2.1.3 ******************************************************
 
     Select Case PercentComplete
       ' Width follows PercentComplete: 0 gives 1 pixel and 100 the full 229 pixels. 40 gives 229 *
@@ -805,14 +795,11 @@ Friend Class Dialog
       lblReceiveFileStatus.Text = StatusText
       lblReceiveFileStatus.Refresh()
     End If
-  '/* END *****************************************************************************
 
   End Sub
 
   Private Sub ctrlActiveBlue_Sending(ByVal State As TorroMex.ActiveBlueSendFileState, ByVal DeviceID As String, ByVal DeviceName As String, ByVal PercentComplete As Integer, ByRef Cancel As Boolean) Handles ctrlActiveBlue.Sending
   Dim StatusText As String = ""
-
-  '/* BEGIN PART2.1.2 ******************************************************
 
     Select Case PercentComplete
       ' Same mapping as the receive bar, measured against shpSendFileStatus1.
@@ -837,7 +824,6 @@ Friend Class Dialog
       lblSendFileStatus.Text = StatusText
       lblSendFileStatus.Refresh()
     End If
-  '/* END *****************************************************************************
 
   End Sub
 End Class
