@@ -296,15 +296,15 @@ Friend Class Dialog
 
   Private Sub cmdAddDevice_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdAddDevice.Click
   '/** lists all available bluetooth-devices that are not remembered yet and let the user choose one to add it to the device-list
-  Dim blnChanged As Boolean
+  Dim blnShowSelectClass As Boolean
   Dim Filter As ActiveBlueDeviceFilter
 
     ' Same filter value as in cmdSelectDevice_Click, so both dialogs offer the same devices.
-    Filter = 1023 'can be any combination of ActiveBlueDeviceClass or ActiveBlueDeviceClassDetailed; Values are added!
-    blnChanged = True
+    Filter = ActiveBlueDeviceFilter.abdf_All 'can be any combination of ActiveBlueDeviceClass or ActiveBlueDeviceClassDetailed; Values are added!
+    blnShowSelectClass = True
 
     ' The list is rebuilt only when ShowAddNewDevice returns True.
-    If ctrlActiveBlue.ShowAddNewDevice(Me.Handle.ToInt32, Filter, blnChanged, "", False) Then 'update listview
+    If ctrlActiveBlue.ShowAddNewDevice(Me.Handle.ToInt32, Filter, blnShowSelectClass, "", False) Then 'update listview
       FillDeviceList()
     End If
 
@@ -364,9 +364,8 @@ Friend Class Dialog
     End Select
 
     ' The list is rebuilt only when the authenticated state flips. With old False and blnChanged
-    ' True (abadrSuccessDeviceHasChanged) it rebuilds. With old True and blnChanged False (failed
-    ' or not available) it rebuilds. abadrSuccess sets blnChanged to blnOldState, so it never
-    ' rebuilds.
+    ' True (abadr_SUCCESS_CHANGED) it rebuilds. With old True and blnChanged False (failed or not
+    ' available) it rebuilds. abadr_SUCCESS sets blnChanged to blnOldState, so it never rebuilds.
     If blnChanged Then
       If Not blnOldState Then
         FillDeviceList()
@@ -395,7 +394,7 @@ Friend Class Dialog
     cmdRefreshDevice.Enabled = False
 
     ' The button stays disabled while RefreshDevices runs. The list is rebuilt for every result
-    ' except abrdrError and abrdrNoChanges.
+    ' except abrdr_BUSY and abrdr_NO_CHANGE.
     RefreshDeviceResult = ctrlActiveBlue.RefreshDevices()
 
     Select Case RefreshDeviceResult
@@ -429,15 +428,14 @@ Friend Class Dialog
   Private Sub cmdSelectDevice_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSelectDevice.Click
   '/** lets the user chooses a device from the device-list
   Dim Filter As ActiveBlueDeviceFilter
-  Dim blnChanged As Boolean
+  Dim blnShowSelectClass As Boolean
   Dim answer, index As Integer
-  Dim Msg As String = ""
 
-    Filter = 1023 'can be any combination of ActiveBlueDeviceClass or ActiveBlueDeviceClassDetailed; Values are added!
-    blnChanged = True
+    Filter = ActiveBlueDeviceFilter.abdf_All 'can be any combination of ActiveBlueDeviceClass or ActiveBlueDeviceClassDetailed; Values are added!
+    blnShowSelectClass = True
 
     ' The returned value is the chosen device index, or -1 when nothing was chosen.
-    answer = ctrlActiveBlue.ShowSelectDevice(Me.Handle.ToInt32(), Filter, blnChanged, Msg, False)
+    answer = ctrlActiveBlue.ShowSelectDevice(Me.Handle.ToInt32(), Filter, blnShowSelectClass, "", False)
 
     If answer > -1 Then 'user has selected a device
       For index = 0 To lvwDevices.Items.Count - 1
@@ -683,7 +681,6 @@ Friend Class Dialog
     If ctrlActiveBlue.SendReceiveState <> ActiveBlueSendReceiveState.absrs_NONE Then
       Beep()
       eventArgs.Cancel = True '/** disable the closing of the form by the user (alt-f4, x in titlebar, ...) until receive process finished whithmanual intervention
-    Else
     End If
   End Sub
 
@@ -703,8 +700,8 @@ Friend Class Dialog
   Private Sub ctrlActiveBlue_DevicesChanged(ByVal eChanged As TorroMex.ActiveBlueDevicesChangedResult) Handles ctrlActiveBlue.DevicesChanged
     Dim tIndex, index As Integer
 
-    ' adcAdded changes the number of devices and so the indexes held in the tags; only a full
-    ' rebuild keeps rows and indexes in step.
+    ' abdcr_DEVICES_CHANGED changes the number of devices and so the indexes held in the tags; only
+    ' a full rebuild keeps rows and indexes in step.
     If (eChanged And ActiveBlueDevicesChangedResult.abdcr_DEVICES_CHANGED) = ActiveBlueDevicesChangedResult.abdcr_DEVICES_CHANGED Then
     'FYI a device was add or deleted to list
       FillDeviceList()
